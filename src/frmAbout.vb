@@ -1,0 +1,15 @@
+''' <summary>
+''' Shows the program's name and version as the assembly gives them.
+''' </summary>
+Public Class frmAbout
+
+    Private Sub frmAbout_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
+        lblProduct.Text = Application.ProductName
+        lblVersion.Text = "Version " & Application.ProductVersion
+    End Sub
+
+    Private Sub btnOK_Click(sender As Object, e As System.EventArgs) Handles btnOK.Click
+        Me.Close()
+    End Sub
+
+End Class
