@@ -316,8 +316,16 @@ Public Class PDFXC_Funcs
         Return Guard(Sub() Pages(page).Path.AddArc(Box(l, t, r, b), startAngle, sweepAngle))
     End Function
 
+    ' The arc closed by two lines through the centre.
     Public Shared Function PXC_Pie(ByVal page As Integer, ByVal l As Double, ByVal t As Double, ByVal r As Double, ByVal b As Double, ByVal startAngle As Double, ByVal sweepAngle As Double) As Integer
-        Return Guard(Sub() Pages(page).Path.AddPie(Box(l, t, r, b), startAngle, sweepAngle))
+        Return Guard(Sub()
+                         Dim rc = Box(l, t, r, b), a = startAngle * Math.PI / 180
+                         Dim c = rc.Center, path = Pages(page).Path
+                         path.StartFigure()
+                         path.AddLine(c, New XPoint(c.X + rc.Width / 2 * Math.Cos(a), c.Y + rc.Height / 2 * Math.Sin(a)))
+                         path.AddArc(rc, startAngle, sweepAngle)
+                         path.CloseFigure()
+                     End Sub)
     End Function
 
     Public Shared Function PXC_Ellipse(ByVal page As Integer, ByVal l As Double, ByVal t As Double, ByVal r As Double, ByVal b As Double) As Integer
