@@ -3,13 +3,13 @@
 ''' </summary>
 Public Class frmAbout
 
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
     Private Sub frmAbout_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         lblProduct.Text = Application.ProductName
         lblVersion.Text = "Version " & Application.ProductVersion
-    End Sub
-
-    Private Sub btnOK_Click(sender As Object, e As System.EventArgs) Handles btnOK.Click
-        Me.Close()
     End Sub
 
 End Class

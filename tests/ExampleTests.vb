@@ -15,14 +15,14 @@ Public Class ExampleTests
         GetType(frmMain).GetField("m_DstFileName", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(form, file)
     End Sub
 
-    Private Shared Function Run(ByVal radio As String) As String
+    Friend Shared Function Run(ByVal radio As String, Optional ByVal viewer As Boolean = False) As String
         Directory.CreateDirectory(Out)
         Dim file = Path.Combine(Out, radio & ".pdf")
         System.IO.File.Delete(file)
         Using form As New frmMain()
             form.Show()
             Control(Of RadioButton)(form, radio).Checked = True
-            Control(Of CheckBox)(form, "chkRun").Checked = False
+            Control(Of CheckBox)(form, "chkRun").Checked = viewer
             SetDestination(form, file)
             Control(Of Button)(form, "btnOK").PerformClick()
         End Using
