@@ -37,7 +37,7 @@ Public Class WindowTests
                                   Control(Of Button)(about, "btnOK").PerformClick()
                               End Sub)
             Control(Of Button)(form, "btnAbout").PerformClick()
-            Assert.StartsWith("PDFXC Version 1.0.0", shown)
+            Assert.Equal("PDFXC Version 1.0.0", shown)
         End Using
     End Sub
 
