@@ -154,12 +154,8 @@ Public Class PDFXC_Funcs
 
     Public Shared Function PXC_NewDocument(ByRef doc As Integer, ByVal key As String, ByVal devCode As String) As Integer
         ' No key is valid for the stand-in: the document is made unregistered whatever is given.
-        Try
-            doc = NewHandle(Nothing, New Doc())
-            Return 0
-        Catch
-            Return -1
-        End Try
+        doc = NewHandle(Nothing, New Doc())
+        Return 0
     End Function
 
     Public Shared Function PXC_SetDocumentInfoA(ByVal doc As Integer, ByVal field As PXC_StdInfoField, ByVal text As String) As Integer
