@@ -44,26 +44,27 @@ Public Class Common
     ''' The page's heading, centred at its top.
     ''' </summary>
     Public Shared Sub MainTitle(ByVal pdf As Integer, ByVal page As Integer, ByVal text As String, ByVal pw As Double, ByVal ph As Double)
-        PXC_SaveState(page)
-        PXC_SetFont(page, "Arial", P2L(20), 2)
-        Center(page, pw / 2, ph - I2L(0.4), text)
-        PXC_RestoreState(page)
+        Center(page, pw / 2, ph - I2L(0.4), text, P2L(20), 2)
     End Sub
 
     ''' <summary>
     ''' A caption centred on x with its top at y.
     ''' </summary>
     Public Shared Sub Title(ByVal pdf As Integer, ByVal page As Integer, ByVal x As Double, ByVal y As Double, ByVal text As String, ByVal size As Double)
-        PXC_SaveState(page)
-        PXC_SetFont(page, "Arial", size, 0)
-        Center(page, x, y, text)
-        PXC_RestoreState(page)
+        Center(page, x, y, text, size, 0)
     End Sub
 
-    Private Shared Sub Center(ByVal page As Integer, ByVal x As Double, ByVal y As Double, ByVal text As String)
+    ''' <summary>
+    ''' Black Arial text of the size and style (2 bold), centred on x with its top at y; the
+    ''' page's own font and colour are kept.
+    ''' </summary>
+    Private Shared Sub Center(ByVal page As Integer, ByVal x As Double, ByVal y As Double, ByVal text As String, ByVal size As Double, ByVal style As Integer)
         Dim w As Double
+        PXC_SaveState(page)
+        PXC_SetFont(page, "Arial", size, style)
         PXC_SetFillColor(page, black)
         PXC_GetTextWidth(page, text, w)
         PXC_TextOut(page, x - w / 2, y, text)
+        PXC_RestoreState(page)
     End Sub
 End Class
