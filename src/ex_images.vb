@@ -190,6 +190,7 @@ Public Class ex_images
         ' Only this pair depends on the second file; if it fails to load, the page is still
         ' completed and 0 is returned.
         If IS_DS_SUCCESSFUL(PXC_AddImageA(pdf, IMG_NAME2, imga)) Then
+            PXC_GetImageDimension(pdf, imga, iw, ih)
             w = I2L(3) : h = I2L(2)
             MakeProportionalSize2(w, h, iw, ih)
             PXC_PlaceImage(pda, imga, l, t, w, h)

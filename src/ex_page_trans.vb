@@ -87,7 +87,7 @@ Public Class ex_page_trans
         PXC_SetPageTransition(rv, PXC_TransitionStyle.TransitionStyle_Box, 2000, 0, 0)
 
         rv = Ex_Trans_BegPage(pdf, "TransitionStyle_Box [Transition_Motion_Out]", 0)
-        PXC_SetPageTransition(rv, PXC_TransitionStyle.TransitionStyle_Box, 2000, 2, 0)
+        PXC_SetPageTransition(rv, PXC_TransitionStyle.TransitionStyle_Box, 2000, 0, 2)
 
         ' n is both the index into tr and the direction code, so tr must stay in
         ' direction-code order.

@@ -420,9 +420,9 @@ Public Class PDFXC_Funcs
 
     '--- Pages of a presentation
 
-    ' style's names are the PDF's; a and b as the transition needs them: the dimension (0
-    ' horizontal, 1 vertical), the motion (0 in, 2 out) or the direction (0 to 4: left to right,
-    ' bottom to top, right to left, top to bottom, top left to bottom right).
+    ' style's names are the PDF's; a as the transition needs it: the dimension (0 horizontal, 1
+    ' vertical) or the direction (0 to 4: left to right, bottom to top, right to left, top to
+    ' bottom, top left to bottom right); b the motion (0 in, 2 out).
     Public Shared Function PXC_SetPageTransition(ByVal page As Integer, ByVal style As PXC_TransitionStyle, ByVal durationMs As Integer, ByVal a As Integer, ByVal b As Integer) As Integer
         Return Guard(Sub()
                          Dim p = Pages(page)
@@ -437,7 +437,7 @@ Public Class PDFXC_Funcs
                              Case PXC_TransitionStyle.TransitionStyle_Blinds
                                  trans.Elements.SetName("/Dm", If(a = 0, "/H", "/V"))
                              Case PXC_TransitionStyle.TransitionStyle_Box
-                                 trans.Elements.SetName("/M", If(a = 0, "/I", "/O"))
+                                 trans.Elements.SetName("/M", If(b = 0, "/I", "/O"))
                              Case PXC_TransitionStyle.TransitionStyle_Wipe, PXC_TransitionStyle.TransitionStyle_Glitter
                                  trans.Elements.SetInteger("/Di", {0, 90, 180, 270, 315}(a))
                          End Select
