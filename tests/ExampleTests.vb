@@ -29,10 +29,14 @@ Public Class ExampleTests
         Return file
     End Function
 
-    Friend Shared Function TextOf(ByVal file As String) As String
-        Using p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & file & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+    Friend Shared Function Output(ByVal tool As String, ByVal args As String) As String
+        Using p = Process.Start(New ProcessStartInfo(tool, args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
             Return p.StandardOutput.ReadToEnd()
         End Using
+    End Function
+
+    Friend Shared Function TextOf(ByVal file As String) As String
+        Return Output("pdftotext", "-layout """ & file & """ -")
     End Function
 
     <Theory>

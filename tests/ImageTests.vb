@@ -41,13 +41,10 @@ Public Class ImageTests
         ' The masked image and the rabbit without its background see through.
         Assert.Equal(2, ImagesOn(doc.Pages(1)).Where(Function(i) i.Elements.ContainsKey("/SMask")).Count())
         ' Each picture on page two keeps its own proportions: as many dots per inch across as down.
-        Dim list = New ProcessStartInfo("pdfimages", "-list -f 2 -l 2 " & Path.Combine(Path.GetTempPath(), "pdfxc-images", "images.pdf")) With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using p = Process.Start(list)
-            For Each line In p.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Skip(2)
-                Dim cols = line.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
-                Assert.Equal(cols(12), cols(13))
-            Next
-        End Using
+        For Each line In ExampleTests.Output("pdfimages", "-list -f 2 -l 2 """ & doc.FullPath & """").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Skip(2)
+            Dim cols = line.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
+            Assert.Equal(cols(12), cols(13))
+        Next
     End Sub
 
     <Fact>
