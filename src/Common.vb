@@ -10,7 +10,6 @@ Public Class Common
 
     Public Shared ReadOnly black As Integer = RGB(0, 0, 0)
     Public Shared ReadOnly white As Integer = RGB(255, 255, 255)
-    Public Shared ReadOnly gray As Integer = RGB(128, 128, 128)
     Public Shared ReadOnly lightgray As Integer = RGB(220, 220, 220)
     Public Shared ReadOnly red As Integer = RGB(220, 20, 60)
     Public Shared ReadOnly green As Integer = RGB(34, 139, 34)

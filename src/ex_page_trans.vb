@@ -19,7 +19,7 @@ Public Class ex_page_trans
         Dim w, h As Double
 
         Dim clrs As Integer()
-        clrs = New Integer() {Common.RGB(192, 192, 192), Common.RGB(255, 255, 255)}
+        clrs = New Integer() {Common.RGB(192, 192, 192), white}
 
         w = PW / 2 : h = PH / 2
         pg = 0
@@ -33,8 +33,8 @@ Public Class ex_page_trans
 
         pda = pg
 
-        re.right = (re.left = 0) + PW
-        re.top = (re.bottom = 0) + PH
+        re.left = 0 : re.right = PW
+        re.bottom = 0 : re.top = PH
 
         PXC_Rect(pda, 0, PH, PW, 0)
         ' Picks white when i is 1 and gray when it is 0.
