@@ -2,10 +2,10 @@ Imports PDFXC.PDFXC_Funcs
 Imports PDFXC.Common
 
 Public Class ex_images
-    Const IMG_NAME As String = "..\\TestFiles\\orig.gif"
-    Const IMG_NAME2 As String = "..\\TestFiles\\rabbit.gif"
-    Const MASK_NAME As String = "..\\TestFiles\\mask.gif"
-    Const META_NAME As String = "..\\TestFiles\\page1.wmf"
+    Const IMG_NAME As String = "..\TestFiles\orig.gif"
+    Const IMG_NAME2 As String = "..\TestFiles\rabbit.gif"
+    Const MASK_NAME As String = "..\TestFiles\mask.gif"
+    Const META_NAME As String = "..\TestFiles\page1.wmf"
 
     ''' <summary>
     ''' Shrinks one side of the width by height box so it takes the source aspect ratio, and
