@@ -13,7 +13,7 @@ Public Class ex_images
     ''' rH 0.5 and rV about 0.67, so height becomes 150. A zero source dimension gives
     ''' non-finite Double results, not an exception.
     ''' </summary>
-    Public Shared Sub MakeProportionalSize2(ByRef width As Double, ByRef height As Double, ByVal srcWidth As Double, ByVal srcHeight As Double)
+    Public Shared Sub MakeProportionalSize(ByRef width As Double, ByRef height As Double, ByVal srcWidth As Double, ByVal srcHeight As Double)
         Dim rH As Double = width / srcWidth, rV As Double = height / srcHeight
         If rH >= rV Then
             width = srcWidth * height / srcHeight
@@ -44,7 +44,7 @@ Public Class ex_images
         PXC_PlaceImage(pda, imga, I2L(1), PH - I2L(1), I2L(3), I2L(2))
         ' The fitted size found here is reused by every later image on this page.
         w = I2L(3) : h = I2L(2)
-        MakeProportionalSize2(w, h, iw, ih)
+        MakeProportionalSize(w, h, iw, ih)
         ' Centres the fitted image in a 3 inch column starting 1 inch from the left. t is
         ' measured down from the page top because y grows upward.
         l = I2L(1) + (I2L(3) - w) / 2
@@ -154,7 +154,7 @@ Public Class ex_images
 
         'Original image
         w = I2L(3) : h = I2L(2)
-        MakeProportionalSize2(w, h, iw, ih)
+        MakeProportionalSize(w, h, iw, ih)
         l = I2L(1) + (I2L(3) - w) / 2
         t = PH - (I2L(1) + (I2L(2) - h) / 2)
         Title(pdf, pda, l + w / 2, t - h - I2L(0.1), "ORIGINAL", P2L(13))
@@ -192,7 +192,7 @@ Public Class ex_images
         If IS_DS_SUCCESSFUL(PXC_AddImageA(pdf, IMG_NAME2, imga)) Then
             PXC_GetImageDimension(pdf, imga, iw, ih)
             w = I2L(3) : h = I2L(2)
-            MakeProportionalSize2(w, h, iw, ih)
+            MakeProportionalSize(w, h, iw, ih)
             PXC_PlaceImage(pda, imga, l, t, w, h)
             PXC_Rect(pda, l, t, l + w, t - h)
             PXC_StrokePath(pda, False)
@@ -231,7 +231,7 @@ Public Class ex_images
 
         w = PW : h = I2L(5)
         PXC_GetImageDimension(pdf, imga, iw, ih)
-        MakeProportionalSize2(w, h, iw, ih)
+        MakeProportionalSize(w, h, iw, ih)
         l = (PW - w) / 2
         t = PH - I2L(1)
         Title(pdf, pda, l + w / 2, t - h - I2L(0.1), "ORIGINAL", P2L(13))
@@ -243,7 +243,7 @@ Public Class ex_images
         ' The arguments are swapped because after the 90 degree turn the image's width runs up
         ' the page and its height runs across it. Afterwards h is the drawn width and w the
         ' drawn height.
-        MakeProportionalSize2(h, w, iw, ih)
+        MakeProportionalSize(h, w, iw, ih)
         ' This centres the horizontal extent w. The caption is drawn below t, at t minus 0.1
         ' inch.
         l = (PW - w) / 2

@@ -7,10 +7,10 @@ Public Class RuleTests
     <Fact>
     Public Sub ProportionalSizeShrinksOnlyTheSideThatOverhangs()
         Dim w As Double = 300, h As Double = 200
-        ex_images.MakeProportionalSize2(w, h, 600, 300)
+        ex_images.MakeProportionalSize(w, h, 600, 300)
         Assert.Equal({300.0, 150.0}, {w, h})
         w = 300 : h = 200
-        ex_images.MakeProportionalSize2(w, h, 100, 200)
+        ex_images.MakeProportionalSize(w, h, 100, 200)
         Assert.Equal({100.0, 200.0}, {w, h})
     End Sub
 
