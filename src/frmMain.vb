@@ -1,4 +1,3 @@
-Imports System.Runtime.InteropServices
 ''' <summary>
 ''' Summary description for frmMain.
 ''' </summary>
